@@ -47,11 +47,11 @@ Namespace ConvertPDF
         ''' <summary>
         ''' The number that stores the revision of the GhostScript library version you are using.
         ''' </summary>
-        Public intRevision As Integer
+        Public intRevision As CLong
 
         ''' <summary>
         ''' The number that stores the revision date of the GhostScript library version you are using.
         ''' </summary>
-        Public intRevisionDate As Integer
+        Public intRevisionDate As CLong
     End Structure
 End Namespace
