@@ -30,7 +30,7 @@ Namespace ConvertPDF
     End Structure
 
     ''' <summary>
-    ''' This mirrors the GS_Revision struct in gsapi_revision imported from the library 
+    ''' This mirrors the gsapi_revision_t struct that gsapi_revision, imported from the library, fills
     ''' </summary>
     <StructLayout(LayoutKind.Sequential)>
     Friend Structure GS_Revision
